@@ -187,17 +187,21 @@ Public Class MainView
             If Not meta Is Nothing Then
                 ' Each form of the text ends in eight spaces. These separate the end from the
                 ' start when the text wraps round while scrolling.
-                If StrConv(meta.artist, VbStrConv.ProperCase) + " - " + StrConv(meta.title, VbStrConv.ProperCase) + "        " <> LBL_TrackInfoScroller.Text Then
-                    If meta.artist.Trim = "" And meta.title.Trim = "" Then
-                        ' With no artist and no title, the station name is shown instead.
-                        LBL_TrackInfoScroller.Text = "Harbor Lights FM        "
-                    ElseIf meta.artist.Trim = "" And meta.title.Trim <> "" Then
-                        LBL_TrackInfoScroller.Text = StrConv(meta.title, VbStrConv.ProperCase) + "        "
-                    ElseIf meta.artist.Trim <> "" And meta.title.Trim = "" Then
-                        LBL_TrackInfoScroller.Text = StrConv(meta.artist, VbStrConv.ProperCase) + "        "
-                    Else
-                        LBL_TrackInfoScroller.Text = StrConv(meta.artist, VbStrConv.ProperCase) + " - " + StrConv(meta.title, VbStrConv.ProperCase) + "        "
-                    End If
+                Dim SongText As String
+                If meta.artist.Trim = "" And meta.title.Trim = "" Then
+                    ' With no artist and no title, the station name is shown instead.
+                    SongText = "Harbor Lights FM        "
+                ElseIf meta.artist.Trim = "" And meta.title.Trim <> "" Then
+                    SongText = StrConv(meta.title, VbStrConv.ProperCase) + "        "
+                ElseIf meta.artist.Trim <> "" And meta.title.Trim = "" Then
+                    SongText = StrConv(meta.artist, VbStrConv.ProperCase) + "        "
+                Else
+                    SongText = StrConv(meta.artist, VbStrConv.ProperCase) + " - " + StrConv(meta.title, VbStrConv.ProperCase) + "        "
+                End If
+                ' A label that shows this text, as it is or scrolled round, is left alone, so the
+                ' scroller keeps its place.
+                If Len(SongText) <> Len(LBL_TrackInfoScroller.Text) Or Not (SongText + SongText).Contains(LBL_TrackInfoScroller.Text) Then
+                    LBL_TrackInfoScroller.Text = SongText
                 End If
 
             End If
