@@ -51,6 +51,7 @@ Public Class MainView
     Private Sub TM_GraphicEQ_Tick(sender As Object, e As EventArgs) Handles TM_GraphicEQ.Tick
         Try
             Dim txtPlayState As String = GetPlayState()
+            Dim OldImage As System.Drawing.Image = PictureBox1.Image
             If txtPlayState = "Paused" Or txtPlayState = "Stopped" Then
                 PictureBox1.Image = Nothing
             Else
@@ -59,6 +60,8 @@ Public Class MainView
                 PictureBox1.Anchor = AnchorStyles.Bottom
                 PictureBox1.Image = Visuals.CreateSpectrumLine(Stream, PictureBox1.Width, PictureBox1.Height, System.Drawing.Color.FromArgb(255, 255, 255), System.Drawing.Color.FromArgb(255, 255, 255), System.Drawing.Color.FromArgb(30, 30, 30), 3, 1, False, False, False)
             End If
+            ' The bitmap that was shown is freed once it has been replaced.
+            If Not OldImage Is Nothing Then OldImage.Dispose()
         Catch ex As Exception
 
         End Try
@@ -98,13 +101,14 @@ Public Class MainView
 
             Song = StationURL
             Try
-                ' The old channel is stopped before its handle is replaced, so it does not keep
-                ' playing unseen.
-                Bass.BASS_ChannelStop(Stream)
+                ' The old stream is stopped and freed before its handle is replaced, so it does not
+                ' keep playing unseen or hold its connection.
+                Bass.BASS_StreamFree(Stream)
+                ' The settings apply to streams created after them.
+                Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PLAYLIST, 1)
+                Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PREBUF, 0)
                 Stream = Un4seen.Bass.Bass.BASS_StreamCreateURL(Song, 0, BASSFlag.BASS_DEFAULT, Nothing, IntPtr.Zero)
                 If Stream <> 0 Then
-                    Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PLAYLIST, 1)
-                    Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PREBUF, 0)
                     Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, TRB_Volume.Value / 1000)
                     ' Passing True makes the channel play from its start.
                     If Not Bass.BASS_ChannelPlay(Stream, True) Then

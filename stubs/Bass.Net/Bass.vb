@@ -146,6 +146,12 @@ Namespace Un4seen.Bass
             Return True
         End Function
 
+        Public Shared Function BASS_StreamFree(handle As Integer) As Boolean
+            If Not BASS_ChannelStop(handle) Then Return False
+            channels.Remove(handle)
+            Return True
+        End Function
+
         ' Playing from play until stop or the end of the connection.
         Public Shared Function BASS_ChannelIsActive(handle As Integer) As BASSActive
             Dim channel = Find(handle)
