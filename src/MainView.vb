@@ -37,14 +37,14 @@ Public Class MainView
             BassNet.Registration("registered.user@mail.example", "YOUR-BASS-REGISTRATION-KEY")
             Me.TRB_Volume.Value = TempVolume
             ' Device -1 is the system default output, at 44100 Hz.
-            Bass.BASS_Init(-1, 44100, Un4seen.Bass.BASSInit.BASS_DEVICE_DEFAULT, IntPtr.Zero)
-            Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, CSng(CDec(TRB_Volume.Value / 1000)))
+            Bass.BASS_Init(-1, 44100, BASSInit.BASS_DEVICE_DEFAULT, IntPtr.Zero)
+            Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, CSng(TRB_Volume.Value / 1000))
             Me.TM_GraphicEQ.Start()
             Me.TM_ScrollingText.Start()
             Me.TM_MP3TAGS.Start()
             Me.TM_SongTitle.Start()
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Sub
 
@@ -81,18 +81,18 @@ Public Class MainView
                 BTN_Play.Text = "4"
             End If
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Sub
 
     Private Sub TRB_Volume_EditValueChanged(sender As Object, e As EventArgs) Handles TRB_Volume.EditValueChanged
         Try
             ' The slider runs from 0 to 1000 and BASS volume from 0 to 1, so 500 gives 0.5.
-            Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, CSng(CDec(TRB_Volume.Value / 1000)))
+            Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, CSng(TRB_Volume.Value / 1000))
             My.Settings.Volume = TRB_Volume.Value
             My.Settings.Save()
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Sub
 
@@ -105,9 +105,9 @@ Public Class MainView
                 ' keep playing unseen or hold its connection.
                 Bass.BASS_StreamFree(Stream)
                 ' The settings apply to streams created after them.
-                Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PLAYLIST, 1)
-                Bass.BASS_SetConfig(Un4seen.Bass.BASSConfig.BASS_CONFIG_NET_PREBUF, 0)
-                Stream = Un4seen.Bass.Bass.BASS_StreamCreateURL(Song, 0, BASSFlag.BASS_DEFAULT, Nothing, IntPtr.Zero)
+                Bass.BASS_SetConfig(BASSConfig.BASS_CONFIG_NET_PLAYLIST, 1)
+                Bass.BASS_SetConfig(BASSConfig.BASS_CONFIG_NET_PREBUF, 0)
+                Stream = Bass.BASS_StreamCreateURL(Song, 0, BASSFlag.BASS_DEFAULT, Nothing, IntPtr.Zero)
                 If Stream <> 0 Then
                     Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, TRB_Volume.Value / 1000)
                     ' Passing True makes the channel play from its start.
@@ -132,7 +132,7 @@ Public Class MainView
             End Try
 
         Catch ex As Exception
-            MsgBox("An Error occured: " & ex.Message.ToString)
+            MsgBox("An Error occured: " & ex.Message)
         End Try
 
     End Sub
@@ -179,7 +179,7 @@ Public Class MainView
             End Select
             Return txtPlayState
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Function
 
@@ -211,7 +211,7 @@ Public Class MainView
             End If
 
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Sub
 
@@ -278,7 +278,7 @@ Public Class MainView
                 End If
             End If
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
 
     End Function
@@ -309,7 +309,7 @@ Public Class MainView
                 TRB_Volume.Value = My.Settings.Volume
             End If
         Catch ex As Exception
-            MsgBox("An Error occured: " + ex.Message.ToString)
+            MsgBox("An Error occured: " + ex.Message)
         End Try
     End Sub
 End Class
