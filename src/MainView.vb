@@ -142,10 +142,7 @@ Public Class MainView
     ''' </summary>
     Public Function GetDownloadSize(ByVal URL As String) As Long
         Try
-            Dim Request As WebRequest
-
-
-            Request = WebRequest.Create(URL)
+            Dim Request As WebRequest = WebRequest.Create(URL)
             Request.Method = "HEAD"
             Using Response As WebResponse = Request.GetResponse
                 Return Response.ContentLength
@@ -228,7 +225,6 @@ Public Class MainView
         Try
             If GetPlayState() = "Playing.." Then
                 LBL_Bitrate.Visible = True
-                Dim len As Long = Bass.BASS_ChannelGetLength(Stream)
                 Dim pos As Long = Bass.BASS_ChannelGetPosition(Stream)
                 Dim time As Double = Bass.BASS_ChannelBytes2Seconds(Stream, pos)
                 Dim span As TimeSpan = TimeSpan.FromSeconds(time)
@@ -271,10 +267,9 @@ Public Class MainView
                     End If
                     ' This rotates the text left by one character per tick, for example "ABC "
                     ' becomes "BC A".
-                    Dim lastChar As String = Microsoft.VisualBasic.Strings.Left(SongText, 1)
+                    Dim firstChar As String = Microsoft.VisualBasic.Strings.Left(SongText, 1)
                     Dim remove1st As String = SongText.Remove(0, 1)
-                    Dim output As String = remove1st + lastChar
-                    Return output
+                    Return remove1st + firstChar
                 End If
             End If
         Catch ex As Exception

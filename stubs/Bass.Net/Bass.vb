@@ -166,12 +166,6 @@ Namespace Un4seen.Bass
             Return True
         End Function
 
-        ' A live stream has no length.
-        Public Shared Function BASS_ChannelGetLength(handle As Integer) As Long
-            Find(handle)
-            Return -1
-        End Function
-
         ' The bytes that the output device, 16-bit stereo at the BASS_Init rate, has played.
         Public Shared Function BASS_ChannelGetPosition(handle As Integer) As Long
             Dim channel = Find(handle)
