@@ -10,7 +10,7 @@ Imports Un4seen.Bass.AddOn.Mix
 Imports System.Windows.Forms
 Imports DevExpress.XtraEditors
 Public Class MainView
-    Public Shared Song As String = "https://stream.harborlights.example/listen/main/live.mp3"
+    Public Shared StreamURL As String = "https://stream.harborlights.example/listen/main/live.mp3"
     Dim Stream As Integer = 0
     Dim Visuals As New Un4seen.Bass.Misc.Visuals
     Dim TempVolume As Integer = 0
@@ -75,7 +75,7 @@ Public Class MainView
                 ' The "Buffering..." text is painted now, because opening the URL below blocks the
                 ' UI thread until it connects.
                 Application.DoEvents()
-                PlayStation(Song)
+                PlayStation(StreamURL)
             Else
                 Bass.BASS_ChannelStop(Stream)
                 BTN_Play.Text = "4"
@@ -99,7 +99,7 @@ Public Class MainView
     Public Sub PlayStation(ByVal StationURL As String, Optional ByVal StationName As String = "")
         Try
 
-            Song = StationURL
+            StreamURL = StationURL
             Try
                 ' The old stream is stopped and freed before its handle is replaced, so it does not
                 ' keep playing unseen or hold its connection.
@@ -107,7 +107,7 @@ Public Class MainView
                 ' The settings apply to streams created after them.
                 Bass.BASS_SetConfig(BASSConfig.BASS_CONFIG_NET_PLAYLIST, 1)
                 Bass.BASS_SetConfig(BASSConfig.BASS_CONFIG_NET_PREBUF, 0)
-                Stream = Bass.BASS_StreamCreateURL(Song, 0, BASSFlag.BASS_DEFAULT, Nothing, IntPtr.Zero)
+                Stream = Bass.BASS_StreamCreateURL(StreamURL, 0, BASSFlag.BASS_DEFAULT, Nothing, IntPtr.Zero)
                 If Stream <> 0 Then
                     Bass.BASS_ChannelSetAttribute(Stream, BASSAttribute.BASS_ATTRIB_VOL, TRB_Volume.Value / 1000)
                     ' Passing True makes the channel play from its start.

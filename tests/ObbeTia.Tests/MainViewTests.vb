@@ -22,8 +22,8 @@ Public Class MainViewTests
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
     End Sub
 
-    Private Shared Function OpenView(song As String, title As String) As ObbeTia.MainView
-        ObbeTia.MainView.Song = song
+    Private Shared Function OpenView(url As String, title As String) As ObbeTia.MainView
+        ObbeTia.MainView.StreamURL = url
         Station.Title = title
         Dim view As New ObbeTia.MainView()
         view.Show()
